@@ -1,0 +1,97 @@
+Public Class Form1
+    Dim dsktop
+    Public WithEvents download As New Net.WebClient
+    Dim dllink
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
+    End Sub
+
+    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        dsktop = Environment.CurrentDirectory 'location of updater
+        Dim curver As String
+        Dim path As String
+        path = Environment.CurrentDirectory & "\Version.txt"
+
+        If System.IO.File.Exists(path) Then
+
+            Dim reader As New System.IO.StreamReader(path)
+
+            While (reader.Peek <> -1)
+                curver += reader.ReadLine
+
+            End While
+            Label1.Text = curver
+        Else
+            MsgBox("Could not find version.txt, please make sure you have opened the program once")
+        End If
+    End Sub
+
+    Public Sub downloadlink()
+        System.Net.WebRequest.DefaultWebProxy = Nothing
+        Dim request As Net.HttpWebRequest
+        Dim response As Net.HttpWebResponse = Nothing
+        Dim reader As IO.StreamReader
+        request = DirectCast(Net.WebRequest.Create("https://updates.example/download.txt"), Net.HttpWebRequest)
+        response = DirectCast(request.GetResponse(), Net.HttpWebResponse)
+        reader = New IO.StreamReader(response.GetResponseStream())
+
+        dllink = reader.ReadToEnd
+
+    End Sub
+    Private Sub download_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles download.DownloadFileCompleted
+        My.Computer.Audio.Play(My.Resources.ok, AudioPlayMode.Background)
+        MsgBox("Download finished", MsgBoxStyle.Information, "How to update")
+        ButtonX1.Enabled = False
+
+        Process.Start(Environment.CurrentDirectory & "\ImageUP.exe")
+        End
+    End Sub
+
+
+    Private Sub download_DownloadProgressChanged(ByVal sender As Object, _
+   ByVal e As System.Net.DownloadProgressChangedEventArgs) Handles download.DownloadProgressChanged
+        ProgressBar1.Value = e.ProgressPercentage
+    End Sub
+    Private Sub ButtonX1_Click(sender As System.Object, e As System.EventArgs) Handles ButtonX1.Click
+        BackgroundWorker1.RunWorkerAsync()
+
+    End Sub
+   
+    Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        ButtonX1.Text = "Checking..."
+        ButtonX1.Enabled = False
+
+        System.Net.WebRequest.DefaultWebProxy = Nothing
+
+        Dim reader As IO.StreamReader
+        Dim response As Net.HttpWebResponse = Nothing
+        Dim request As Net.HttpWebRequest
+        Dim dodl As Object
+        Dim online, curver As String
+
+        request = DirectCast(Net.WebRequest.Create("https://updates.example/version.txt"), Net.HttpWebRequest)
+        response = DirectCast(request.GetResponse(), Net.HttpWebResponse)
+        reader = New IO.StreamReader(response.GetResponseStream())
+
+        online = reader.ReadToEnd
+        curver = Label1.Text
+        Label2.Text = online
+        downloadlink()
+
+        ButtonX1.Text = "Done"
+
+        If online.Contains(curver) Then
+
+            MsgBox("You have the current version", MsgBoxStyle.Information, "Update")
+
+        Else
+            dodl = MessageBox.Show("Newer version available", "Update", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            If dodl = DialogResult.Yes Then
+
+                download = New System.Net.WebClient
+                download.DownloadFileAsync(New Uri(dllink), dsktop & "\ImageUP.exe")
+
+
+            End If
+        End If
+    End Sub
+End Class
