@@ -30,7 +30,7 @@ Public Class Form1
         Dim request As Net.HttpWebRequest
         Dim response As Net.HttpWebResponse = Nothing
         Dim reader As IO.StreamReader
-        request = DirectCast(Net.WebRequest.Create("https://updates.example/download.txt"), Net.HttpWebRequest)
+        request = DirectCast(Net.WebRequest.Create(My.Settings.UpdateServer & "download.txt"), Net.HttpWebRequest)
         response = DirectCast(request.GetResponse(), Net.HttpWebResponse)
         reader = New IO.StreamReader(response.GetResponseStream())
 
@@ -68,7 +68,7 @@ Public Class Form1
         Dim dodl As Object
         Dim online, curver As String
 
-        request = DirectCast(Net.WebRequest.Create("https://updates.example/version.txt"), Net.HttpWebRequest)
+        request = DirectCast(Net.WebRequest.Create(My.Settings.UpdateServer & "version.txt"), Net.HttpWebRequest)
         response = DirectCast(request.GetResponse(), Net.HttpWebResponse)
         reader = New IO.StreamReader(response.GetResponseStream())
 
