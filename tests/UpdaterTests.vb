@@ -42,8 +42,9 @@ Public Class UpdaterTests
         While Not answerer.HasExited AndAlso Date.Now < until
             Application.DoEvents()
         End While
-        If Not answerer.HasExited Then answerer.Kill()
-        Assert.True(answerer.HasExited, "the dialog never showed: " & answerer.StartInfo.Arguments)
+        Dim shown = answerer.HasExited
+        If Not shown Then answerer.Kill()
+        Assert.True(shown, "the dialog never showed: " & answerer.StartInfo.Arguments)
     End Sub
 
     <Fact>
