@@ -19,6 +19,7 @@ Public Class Form1
                 curver += reader.ReadLine
 
             End While
+            reader.Close()
             Label1.Text = curver
         Else
             MsgBox("Could not find version.txt, please make sure you have opened the program once")
@@ -35,6 +36,7 @@ Public Class Form1
         reader = New IO.StreamReader(response.GetResponseStream())
 
         dllink = reader.ReadToEnd
+        response.Close()
 
     End Sub
     Private Sub download_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles download.DownloadFileCompleted
@@ -73,6 +75,7 @@ Public Class Form1
         reader = New IO.StreamReader(response.GetResponseStream())
 
         online = reader.ReadToEnd
+        response.Close()
         curver = Label1.Text
         Label2.Text = online
         downloadlink()

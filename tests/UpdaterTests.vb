@@ -10,8 +10,6 @@ Public Class UpdateServer
     Public Sub New()
         Dim settings = GetType(Form1).Assembly.GetType("Updater.My.MySettings").GetProperty("Default").GetValue(Nothing)
         CType(settings, Configuration.ApplicationSettingsBase)("UpdateServer") = Address
-        ' Each check leaves its two responses open; more checks in one process need more connections.
-        Net.ServicePointManager.DefaultConnectionLimit = 16
         Threading.Thread.Sleep(1000)
     End Sub
 
