@@ -59,8 +59,8 @@ Public Class Form1
     End Sub
    
     Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        ButtonX1.Text = "Checking..."
-        ButtonX1.Enabled = False
+        Me.Invoke(New MethodInvoker(Sub() ButtonX1.Text = "Checking..."))
+        Me.Invoke(New MethodInvoker(Sub() ButtonX1.Enabled = False))
 
         System.Net.WebRequest.DefaultWebProxy = Nothing
 
@@ -76,22 +76,22 @@ Public Class Form1
 
         online = reader.ReadToEnd
         response.Close()
-        curver = Label1.Text
-        Label2.Text = online
+        curver = Me.Invoke(New Func(Of String)(Function() Label1.Text))
+        Me.Invoke(New MethodInvoker(Sub() Label2.Text = online))
         downloadlink()
 
-        ButtonX1.Text = "Done"
+        Me.Invoke(New MethodInvoker(Sub() ButtonX1.Text = "Done"))
 
         If online.Contains(curver) Then
 
-            MsgBox("You have the current version", MsgBoxStyle.Information, "Update")
+            Me.Invoke(New MethodInvoker(Sub() MsgBox("You have the current version", MsgBoxStyle.Information, "Update")))
 
         Else
-            dodl = MessageBox.Show("Newer version available", "Update", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            dodl = Me.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show("Newer version available", "Update", MessageBoxButtons.YesNo, MessageBoxIcon.Question)))
             If dodl = DialogResult.Yes Then
 
                 download = New System.Net.WebClient
-                download.DownloadFileAsync(New Uri(dllink), dsktop & "\ImageUP.exe")
+                Me.Invoke(New MethodInvoker(Sub() download.DownloadFileAsync(New Uri(dllink), dsktop & "\ImageUP.exe")))
 
 
             End If

@@ -10,6 +10,8 @@ Public Class UpdateServer
     Public Sub New()
         Dim settings = GetType(Form1).Assembly.GetType("Updater.My.MySettings").GetProperty("Default").GetValue(Nothing)
         CType(settings, Configuration.ApplicationSettingsBase)("UpdateServer") = Address
+        ' A control touched from another thread than the form's throws, as under a debugger on Windows.
+        Control.CheckForIllegalCrossThreadCalls = True
         Threading.Thread.Sleep(1000)
     End Sub
 
