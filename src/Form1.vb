@@ -82,7 +82,7 @@ Public Class Form1
 
         Me.Invoke(New MethodInvoker(Sub() ButtonX1.Text = "Done"))
 
-        If online.Contains(curver) Then
+        If online.Trim = curver Then
 
             Me.Invoke(New MethodInvoker(Sub() MsgBox("You have the current version", MsgBoxStyle.Information, "Update")))
 
