@@ -40,6 +40,10 @@ Public Class Form1
 
     End Sub
     Private Sub download_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles download.DownloadFileCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Download failed")
+            Return
+        End If
         My.Computer.Audio.Play(My.Resources.ok, AudioPlayMode.Background)
         MsgBox("Download finished", MsgBoxStyle.Information, "How to update")
         ButtonX1.Enabled = False
@@ -95,6 +99,14 @@ Public Class Form1
 
 
             End If
+        End If
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Update")
+            ButtonX1.Text = "Check"
+            ButtonX1.Enabled = True
         End If
     End Sub
 End Class

@@ -8,11 +8,16 @@ Public Class UpdateServer
     Private ReadOnly server As Process = Process.Start("python3", "-m http.server 8765 --bind 127.0.0.1 --directory """ & Folder & """")
 
     Public Sub New()
-        Dim settings = GetType(Form1).Assembly.GetType("Updater.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        CType(settings, Configuration.ApplicationSettingsBase)("UpdateServer") = Address
+        PointUpdaterAt(Address)
         ' A control touched from another thread than the form's throws, as under a debugger on Windows.
         Control.CheckForIllegalCrossThreadCalls = True
         Threading.Thread.Sleep(1000)
+    End Sub
+
+    ' Points the updater's UpdateServer setting at address.
+    Public Shared Sub PointUpdaterAt(address As String)
+        Dim settings = GetType(Form1).Assembly.GetType("Updater.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        CType(settings, Configuration.ApplicationSettingsBase)("UpdateServer") = address
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -90,6 +95,36 @@ Public Class UpdaterTests
             Assert.Equal("1.2.0", form.Controls("Label2").Text)
             Assert.False(File.Exists(Path.Combine(folder, "ImageUP.exe")))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub CheckAndDownloadSayWhenTheyFail()
+        Dim folder = MainFolder("1.1.0")
+        Dim server = Directory.CreateDirectory(Path.Combine(folder, "server")).FullName
+        File.WriteAllText(Path.Combine(server, "version.txt"), "1.2.0")
+        File.WriteAllText(Path.Combine(server, "download.txt"), "http://localhost:8767/ImageUP.exe")
+        Dim python = Process.Start("python3", "-m http.server 8766 --bind 127.0.0.1 --directory """ & server & """")
+        Try
+            Using form As New Form1
+                form.Show()
+                UpdateServer.PointUpdaterAt("http://127.0.0.1:8767/")
+                Dim answerer = Answer("Update", "space")
+                CType(form.Controls("ButtonX1"), Button).PerformClick()
+                WaitFor(answerer)
+                Assert.Equal("Check", form.Controls("ButtonX1").Text)
+                Assert.True(form.Controls("ButtonX1").Enabled)
+
+                UpdateServer.PointUpdaterAt("http://127.0.0.1:8766/")
+                answerer = Answer("Update", "space")
+                Dim failed = Answer("Download failed", "space")
+                CType(form.Controls("ButtonX1"), Button).PerformClick()
+                WaitFor(answerer)
+                WaitFor(failed)
+            End Using
+        Finally
+            UpdateServer.PointUpdaterAt(UpdateServer.Address)
+            python.Kill()
+        End Try
     End Sub
 
     <Fact>
