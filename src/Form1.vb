@@ -1,12 +1,12 @@
 Public Class Form1
-    Dim dsktop
+    Dim updaterFolder
     Public WithEvents download As New Net.WebClient
     Dim dllink
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
     End Sub
 
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        dsktop = Environment.CurrentDirectory 'location of updater
+        updaterFolder = Environment.CurrentDirectory 'location of updater
         Dim curver As String
         Dim path As String
         path = Environment.CurrentDirectory & "\Version.txt"
@@ -95,7 +95,7 @@ Public Class Form1
             If dodl = DialogResult.Yes Then
 
                 download = New System.Net.WebClient
-                Me.Invoke(New MethodInvoker(Sub() download.DownloadFileAsync(New Uri(dllink), dsktop & "\ImageUP.exe")))
+                Me.Invoke(New MethodInvoker(Sub() download.DownloadFileAsync(New Uri(dllink), updaterFolder & "\ImageUP.exe")))
 
 
             End If
